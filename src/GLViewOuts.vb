@@ -350,6 +350,10 @@ Public Class GLViewOuts
     End Sub
     Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
         If DataGridView1.Rows.Count > 0 Then
+            ' Excel opens the report's HTML table as a sheet.
+            Dim dlgSave As New SaveFileDialog
+            dlgSave.Filter = "Excel Files (*.xls)|*.xls"
+            If dlgSave.ShowDialog() = DialogResult.OK Then System.IO.File.WriteAllText(dlgSave.FileName, ConvertToHtmlFile())
         Else
             MsgBox("No Data Exist to Export!")
         End If
@@ -397,9 +401,7 @@ Public Class GLViewOuts
         BranchList.ClearSelected()
         For i = 0 To BranchList.Items.Count - 1
             BranchList.SelectedItem = i
-            ' Only the first character of the item text is compared with sBranCode, so "12 -
-            ' North" reads as 1.
-            If Val(Microsoft.VisualBasic.Left(UCase(BranchList.Items(i).ToString), 1)) = sBranCode Then
+            If Val(UCase(BranchList.Items(i).ToString)) = sBranCode Then
                 BranchList.SetItemCheckState(i, CheckState.Checked)
             Else
                 BranchList.SetItemCheckState(i, CheckState.Unchecked)
