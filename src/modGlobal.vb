@@ -30,9 +30,9 @@ Public Module modGlobal
 
     Private Function getdata(ByVal dsnStr As String, ByVal cmdQuery As SqlCommand) As DataTable
         Dim dtTable As New DataTable
+        Dim daData As New SqlDataAdapter(cmdQuery)
         Using conData As New SqlConnection(dsnStr)
             cmdQuery.Connection = conData
-            Dim daData As New SqlDataAdapter(cmdQuery)
             daData.Fill(dtTable)
         End Using
         Return dtTable

@@ -4,7 +4,7 @@
 Public Class GLVIEWLDGR
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lblSource As New System.Windows.Forms.Label
+    Private lblSource As New System.Windows.Forms.Label
 
     Public Sub New(ByVal sAcctCode As String, ByVal dBranch As Decimal)
         lblSource.Dock = System.Windows.Forms.DockStyle.Fill
