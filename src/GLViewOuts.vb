@@ -214,9 +214,9 @@ Public Class GLViewOuts
         ' sbranlist goes into in(...) without quotes. Checked items "01 - Main" and "02 - East"
         ' give "01 ,02 ".
         If Len(Trim(sbranlist)) > 0 Then mQuery = mQuery & "and a.brancode in(" & sbranlist & ") "
-        ' The salesperson filter applies only while sperdesc.SelectedText is non-empty. The code
+        ' The salesperson filter applies only while a name shows in sperdesc. The code
         ' compared is sperdesc.SelectedValue, not the displayed name.
-        If Len(Trim(sperdesc.SelectedText)) > 0 Then mQuery += "and b.spercode='" & Replace(Trim(sperdesc.SelectedValue), "'", "''") & "' "
+        If Len(Trim(sperdesc.Text)) > 0 Then mQuery += "and b.spercode='" & Replace(Trim(sperdesc.SelectedValue), "'", "''") & "' "
         mQuery += "group by a.brancode,a.acctcode,b.acctdesc "
         mQuery += "union all "
         mQuery += "select a.brancode,a.dracctcode,b.acctdesc,"
@@ -230,7 +230,7 @@ Public Class GLViewOuts
             mQuery += "and a.dracctcode between '" & Replace(acctcdfm.Text, "'", "''") & "' and '" & Replace(acctcdto.Text, "'", "''") & "' "
         End If
         If Len(Trim(sbranlist)) > 0 Then mQuery = mQuery & "and a.brancode in(" & sbranlist & ") "
-        If Len(Trim(sperdesc.SelectedText)) > 0 Then mQuery += "and b.spercode='" & Replace(Trim(sperdesc.SelectedValue), "'", "''") & "' "
+        If Len(Trim(sperdesc.Text)) > 0 Then mQuery += "and b.spercode='" & Replace(Trim(sperdesc.SelectedValue), "'", "''") & "' "
         mQuery += "group by a.brancode,a.dracctcode,b.acctdesc "
         mQuery += "union all "
         mQuery += "select a.brancode,a.cracctcode,b.acctdesc,"
@@ -244,7 +244,7 @@ Public Class GLViewOuts
             mQuery += "and a.cracctcode between '" & Replace(acctcdfm.Text, "'", "''") & "' and '" & Replace(acctcdto.Text, "'", "''") & "' "
         End If
         If Len(Trim(sbranlist)) > 0 Then mQuery = mQuery & "and a.brancode in(" & sbranlist & ") "
-        If Len(Trim(sperdesc.SelectedText)) > 0 Then mQuery += "and b.spercode='" & Replace(Trim(sperdesc.SelectedValue), "'", "''") & "' "
+        If Len(Trim(sperdesc.Text)) > 0 Then mQuery += "and b.spercode='" & Replace(Trim(sperdesc.SelectedValue), "'", "''") & "' "
         mQuery += "group by a.brancode,a.cracctcode,b.acctdesc "
         mQuery += ") dt "
         mQuery += "group by dt.acctcode,dt.acctdesc "
@@ -476,7 +476,7 @@ Public Class GLViewOuts
                             If Len(Trim(DataGridView1.Rows(iRows).Cells(iCols).Value)) <= 0 Then
                                 sbhtml.Append("&nbsp")
                             Else
-                                sbhtml.Append(DataGridView1.Rows(iRows).Cells(iCols).Value)
+                                sbhtml.Append(System.Net.WebUtility.HtmlEncode(DataGridView1.Rows(iRows).Cells(iCols).Value))
                             End If
                         End If
                         sbhtml.Append("</td>")

@@ -45,7 +45,7 @@ Public Module Tests
         Exec("delete from branches; delete from glaccts; delete from gltran; delete from gltranlink;" &
              "insert into branches values (1,'Main'),(12,'North');" &
              "insert into glaccts values (1,'C001','Alpha Stores','CUSTOMERS','S01'),(12,'C001','Alpha Stores','CUSTOMERS','S01')," &
-             "(1,'C002','Gamma Traders','CUSTOMERS','S02'),(1,'V001','Beta Supplies','VENDORS',null),(1,'E001','Rent','EXPENSES',null)," &
+             "(1,'C002','Gamma Traders <Retail>','CUSTOMERS','S02'),(1,'V001','Beta Supplies','VENDORS',null),(1,'E001','Rent','EXPENSES',null)," &
              "(1,'S01','Sam Sales','SALESPERSONS',null),(1,'S02','Sue Sales','SALESPERSONS',null),(12,'S03','Tom North','SALESPERSONS',null);" &
              "insert into gltran values (1,'C001'," & Day(-14) & ",1000.50,'D',0),(12,'C001'," & Day(-13) & ",200,'D',null)," &
              "(1,'C001'," & Day(-12) & ",99,'D',1),(1,'C001'," & Day(20) & ",500,'D',0),(1,'C002'," & Day(-10) & ",300,'C',0)," &
@@ -70,7 +70,7 @@ Public Module Tests
         Dim frmOuts As GLViewOuts = OpenOuts()
         CType(Ctl(frmOuts, "BranchList"), CheckedListBox).SetItemChecked(1, True)
         Item(frmOuts, "cmdShow").PerformClick()
-        Expect("rows", Rows(frmOuts), "1|C001|Alpha Stores|1250.5|0;2|C002|Gamma Traders|0|300;3|V001|Beta Supplies|0|450")
+        Expect("rows", Rows(frmOuts), "1|C001|Alpha Stores|1250.5|0;2|C002|Gamma Traders <Retail>|0|300;3|V001|Beta Supplies|0|450")
         Expect("debit total", Ctl(frmOuts, "tdebit").Text, "1250.5")
         Expect("credit total", Ctl(frmOuts, "tcredit").Text, "750")
         Expect("date saved", IO.File.ReadAllText(CalcDateFile()), Format(Today, "yyyy-MM-dd"))
@@ -86,10 +86,9 @@ Public Module Tests
         Ctl(frmOuts, "acctcdfm").Text = ""
         Ctl(frmOuts, "acctcdto").Text = ""
         cboSper.SelectedIndex = 1
-        cboSper.Focus()
-        cboSper.SelectAll()
+        cboSper.Select(0, 0)
         Item(frmOuts, "cmdShow").PerformClick()
-        Expect("salesperson", Rows(frmOuts), "1|C002|Gamma Traders|0|300")
+        Expect("salesperson", Rows(frmOuts), "1|C002|Gamma Traders <Retail>|0|300")
     End Sub
 
     Private Sub TestShowChecks()
@@ -187,7 +186,7 @@ Public Module Tests
     End Sub
 
     Private Sub ExpectReport(ByVal sHtml As String)
-        For Each sCell As String In {">DEMO TRADING CO.<", ">C001<", ">Alpha Stores<", ">1050.5<", ">Beta Supplies<", ">450<", "Total : ", ">750<"}
+        For Each sCell As String In {">DEMO TRADING CO.<", ">C001<", ">Alpha Stores<", ">1050.5<", ">Beta Supplies<", ">Gamma Traders &lt;Retail&gt;<", ">450<", "Total : ", ">750<"}
             If Not sHtml.Contains(sCell) Then Throw New Exception("report lacks " & sCell)
         Next
     End Sub
