@@ -120,10 +120,10 @@ Public Module Tests
     Private Sub TestExport()
         Dim frmOuts As GLViewOuts = OpenOuts()
         Dim sFile As String = IO.Path.Combine(sStartupPath, "outstanding.xls")
-        Expect("empty", MessageOf(Sub() Item(frmOuts, "CompanyProfileToolStripMenuItem").PerformClick()), "No Data Exist to Export!")
+        Expect("empty", MessageOf(Sub() Item(frmOuts, "ExportToExcelToolStripMenuItem").PerformClick()), "No Data Exist to Export!")
         Item(frmOuts, "cmdShow").PerformClick()
         IO.File.Delete(sFile)
-        WithDialog("DialogForm", Sub() Item(frmOuts, "CompanyProfileToolStripMenuItem").PerformClick(),
+        WithDialog("DialogForm", Sub() Item(frmOuts, "ExportToExcelToolStripMenuItem").PerformClick(),
                    Sub(frmSave)
                        frmSave.Controls.OfType(Of ComboBox).First(Function(c) c.Focused).Text = sFile
                        frmSave.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
