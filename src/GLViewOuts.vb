@@ -8,7 +8,7 @@ Public Class GLViewOuts
 
 #Region " Windows Form Designer generated code "
 
-    Private misErrors As VariantType
+    Private misErrors As Integer
     Private mQuery As String
     Private mErrMessage As String
     Private AlowAdd As Boolean, AlowEdt As Boolean, AlowDel As Boolean
@@ -27,13 +27,13 @@ Public Class GLViewOuts
 
         Select Case keyPressed
             Case Keys.Enter
-                Dim GetControl As String
+                Dim sControlType As String
 
                 ' The match is on the exact type name, so a derived control type with its own name
                 ' gets default Enter handling.
-                GetControl = ActiveControl.GetType.Name.Trim.ToString.ToUpper
+                sControlType = ActiveControl.GetType.Name.Trim.ToUpper
 
-                Select Case GetControl
+                Select Case sControlType
                     Case "TextBox".ToUpper
                         System.Windows.Forms.SendKeys.Send("{tab}")
                         Return True
@@ -101,10 +101,10 @@ Public Class GLViewOuts
     Private Sub BindSalePersons()
         ' Only salespersons of the session branch sBranCode are listed, whatever branches are
         ' checked.
-        Dim MenuDT As DataTable = GetSalePersons(sBranCode)
+        Dim dtSalePersons As DataTable = GetSalePersons(sBranCode)
         sperdesc.DisplayMember = "acctdesc"
         sperdesc.ValueMember = "acctcode"
-        sperdesc.DataSource = MenuDT.DefaultView
+        sperdesc.DataSource = dtSalePersons.DefaultView
         ' Clears the displayed name so that no salesperson filter is active after load.
         sperdesc.Text = ""
     End Sub
@@ -132,7 +132,7 @@ Public Class GLViewOuts
     Private Sub cmdShowReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShow.Click
         Dim lItem As Object
         Dim xHyphen() As String, xAllString() As String
-        Dim xImanTemp As String, xImanTemp2 As String
+        Dim xItemText As String
         Dim mdtTemp As DataTable
         Dim i As Integer, ix As Integer
         Dim totalamount As Double = 0
@@ -143,13 +143,12 @@ Public Class GLViewOuts
         sbranlist = ""
         For Each lItem In BranchList.CheckedItems
             If Len(Trim(sbranlist)) <> 0 Then sbranlist = sbranlist & ","
-            xImanTemp = UCase(lItem.ToString)
-            xImanTemp2 = xImanTemp
+            xItemText = UCase(lItem.ToString)
             ReDim xHyphen(0)
             xHyphen(0) = "-"
-            xAllString = xImanTemp2.Split(xHyphen, StringSplitOptions.RemoveEmptyEntries)
-            For Each xUserString As String In xAllString
-                sbranlist = sbranlist & xUserString
+            xAllString = xItemText.Split(xHyphen, StringSplitOptions.RemoveEmptyEntries)
+            For Each xBranCode As String In xAllString
+                sbranlist = sbranlist & xBranCode
                 Exit For
             Next
         Next
@@ -371,17 +370,17 @@ Public Class GLViewOuts
 
     Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         Dim iBranchCode As Integer = 0
-        ' A header double-click (RowIndex -1) raises an error that is skipped. sBillNo stays empty
-        ' and nothing opens.
-        Dim sBillNo As String = ""
+        ' A header double-click (RowIndex -1) raises an error that is skipped. sAcctCode stays
+        ' empty and nothing opens.
+        Dim sAcctCode As String = ""
         On Error Resume Next
         With DataGridView1
             iBranchCode = .Rows(e.RowIndex).Cells("brancode").Value
-            sBillNo = .Rows(e.RowIndex).Cells("acctcode").Value
+            sAcctCode = .Rows(e.RowIndex).Cells("acctcode").Value
         End With
         On Error GoTo 0
-        If Len(Trim(sBillNo)) > 0 Then
-            sLinkDoc = sBillNo
+        If Len(Trim(sAcctCode)) > 0 Then
+            sLinkDoc = sAcctCode
             sFormname = "GLVIEWLDGR"
             sMenudesc = "General Ledger"
 
