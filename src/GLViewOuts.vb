@@ -56,7 +56,7 @@ Public Class GLViewOuts
         Dim dtTemp As DataTable
         Dim iRow As Integer
         Dim mFileVersion As String = "", dll As String
-        Dim sFullPath As String, sDllName As String, obj As Object
+        Dim obj As Object
         dll = Me.GetType.Assembly.GetName.Name
         dll = dll + ".dll"
         ' The title shows the version of this assembly's dll in sComponentPath, or no version when
@@ -134,8 +134,7 @@ Public Class GLViewOuts
         Dim xHyphen() As String, xAllString() As String
         Dim xItemText As String
         Dim mdtTemp As DataTable
-        Dim i As Integer, ix As Integer
-        Dim totalamount As Double = 0
+        Dim i As Integer
         Dim iRow As Integer
 
         ' Only the text before the first hyphen of each checked item is kept, so a hyphen inside a
@@ -166,7 +165,7 @@ Public Class GLViewOuts
             ' Counts days from the chosen date to now, with today counted as day 1. With
             ' sReportLimitDays = 30, a date 30 days back gives 31 and is rejected. The picker is
             ' then reset to now minus 30 days.
-            i = 0 : i = DateDiff(DateInterval.Day, mcalcdate, Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) : i = i + 1
+            i = DateDiff(DateInterval.Day, mcalcdate, Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) : i = i + 1
             If i > sReportLimitDays Then
                 mcalcdate = Now.AddDays((sReportLimitDays * -1))
                 MsgBox("Please dont use date beyond { " & Format((mcalcdate), sDTDefaultFMT) & " } ")
@@ -249,7 +248,6 @@ Public Class GLViewOuts
         mQuery += "group by dt.acctcode,dt.acctdesc "
         mQuery += "having sum(isnull(dt.closamnt,0))<>0 "
         mQuery += "order by 1 "
-        dtTable = New DataTable("RptTable")
         dtTable = getdataseq(dsnCompType, dsnCompStr, mQuery)
 
         DataGridView1.DataSource = dtTable.DefaultView
@@ -328,8 +326,7 @@ Public Class GLViewOuts
             If destout = 1 Or destout = 2 Then
                 Me.Cursor = Cursors.Default
 
-                Dim strHTML As String = ""
-                strHTML = ConvertToHtmlFile()
+                Dim strHTML As String = ConvertToHtmlFile()
 
                 Me.Cursor = Cursors.Default
                 Dim fDialog As ShowHTMLRpt = New ShowHTMLRpt
@@ -412,7 +409,6 @@ Public Class GLViewOuts
     ''' grid (Debit, Credit) are right-aligned in the HTML too.
     ''' </summary>
     Private Function ConvertToHtmlFile() As String
-        Dim str As String = ""
         Dim sbhtml As New StringBuilder
 
         sbhtml.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
@@ -429,11 +425,6 @@ Public Class GLViewOuts
         sbhtml.Append("<center><h1>" & scompnameprint & "</center></h1>")
         sbhtml.Append("<center><h3>" & sMenudesc & "</center></h3>")
         sbhtml.Append("<center><h3>As On dated : " & Format(Me.calcdate.Value, sDTDefaultFMT) & "</center></h3>")
-
-        Dim strColors As String = ""
-        strColors = "ROWID,ACCTCODE,ACCTDESC,DEBIT,CREDIT"
-        Dim strColors1 As String = ""
-        strColors1 = "ROWID,DEBIT,CREDIT"
 
         sbhtml.Append("<p class='ex1'>")
         sbhtml.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
@@ -510,7 +501,6 @@ Public Class GLViewOuts
         sbhtml.Append("</body>")
         sbhtml.Append("</html>")
 
-        str = sbhtml.ToString()
-        Return str
+        Return sbhtml.ToString()
     End Function
 End Class
