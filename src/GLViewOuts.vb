@@ -6,7 +6,7 @@ Imports System.ComponentModel
 Imports System.Text
 Public Class GLViewOuts
 
-#Region " Windows Form Designer generated code "
+#Region " Declarations "
 
     Private misErrors As Integer
     Private mQuery As String

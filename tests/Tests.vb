@@ -1,4 +1,4 @@
-' The tests: each job of the Outstanding screen run through GLViewOuts as the example host opens
+' The tests: each use of the Outstanding screen run through GLViewOuts as the example host opens
 ' it, under Mono and Xvfb, against the SQL Server stand-in and MariaDB. The last line printed reads
 ' "N passed, N failed".
 Imports System.Reflection
